@@ -1,0 +1,400 @@
+Imports System.Net
+Imports System.IO
+Imports System.Xml
+Imports System.ServiceModel.Syndication
+Imports System.Text.RegularExpressions
+Imports Newtonsoft.Json
+Imports Newtonsoft.Json.Linq
+Imports System.ComponentModel
+
+
+Public Class FrMain
+    'Variables
+    Public XML_Str_Compare As String
+    Public XML_Str_Getting As String
+    Public Title_Of_Document As String = "Title"
+    Public URL_XML As String = "http://www.scorespro.com/rss2/live-soccer.xml"
+    Public Scorepro_Socer As String = "http://www.scorespro.com/rss2/live-soccer.xml"
+    Public OPAP_News As String = "http://applications.opap.gr/gamefeeds/feeds/games/lotto.rss"
+    Public ImportantNews As String = "http://www.news.gr/rss.ashx?colid=2"
+    Public InGrGreece As String = "http://rss.in.gr/feed/news/greece/"
+    Public ToStoiximaGr As String = "http://www.tostoixima.gr/live_soccer_main.aspx?id=3"
+    Public FicerForEX As String = "http://api.fixer.io/latest"
+    Public GameLinks As New ArrayList
+    Public Pages As New ArrayList
+    Public Pages_html As New ArrayList
+
+
+    'Form Load
+    Private Sub FrMain_Load(sender As Object, e As EventArgs) Handles MyBase.Load
+
+        ComboServer.SelectedItem = GetSetting("Seltatro_Livescore", "StartUp", "ComboServer", "ScoresPro")
+        ComboSport.SelectedItem = GetSetting("Seltatro_Livescore", "StartUp", "ComboSport", "Soccer")
+        CheckRssEnable.Checked = GetSetting("LiveDisplay", "StartUp", "CheckRssEnable", CStr(False))
+        CheckMobile.Checked = GetSetting("LiveDisplay", "StartUp", "CheckMobile", CStr(False))
+
+        ListBox1.Items.Add("Ready with: " + ComboServer.SelectedItem.ToString)
+
+    End Sub
+
+    'COMBOBOX SELECT SERVER
+    Private Sub ComboServer_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ComboServer.SelectedIndexChanged
+
+        SaveSetting("Seltatro_Livescore", "StartUp", "ComboServer", CStr(ComboServer.SelectedItem))
+        If ComboServer.SelectedItem = "ScoresPro" Then
+            URL_XML = Scorepro_Socer
+            WebBrowser1.Visible = True
+            TextBox1.Visible = False
+            ToolStripStatusLabel.Text = "Load Score Pro Feed"
+            TimerScanServer.Interval = 500
+
+        ElseIf ComboServer.SelectedItem = "StoiximaGr" Then
+            URL_XML = ToStoiximaGr
+            ToolStripStatusLabel.Text = "Load Stoiximagr Feed"
+            WebBrowser1.Visible = True
+            TextBox1.Visible = False
+            TimerScanServer.Interval = 2000
+
+        ElseIf ComboServer.SelectedItem = "OPAP News" Then
+            URL_XML = OPAP_News
+            ToolStripStatusLabel.Text = "Load Opap News Feed"
+            WebBrowser1.Visible = True
+            TextBox1.Visible = False
+            TimerScanServer.Interval = 2000
+
+        ElseIf ComboServer.SelectedItem = "News" Then
+            URL_XML = InGrGreece
+            ToolStripStatusLabel.Text = "Load Greek News Feed"
+            WebBrowser1.Visible = True
+            TextBox1.Visible = False
+            TimerScanServer.Interval = 2000
+
+        ElseIf ComboServer.SelectedItem = "ForEx" Then
+            URL_XML = FicerForEX
+            ToolStripStatusLabel.Text = "Load Greek News Feed"
+            WebBrowser1.Visible = True
+            TextBox1.Visible = False
+            TimerScanServer.Interval = 2000
+
+        End If
+
+    End Sub
+
+    Private Sub ComboSport_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ComboSport.SelectedIndexChanged
+
+        SaveSetting("Seltatro_ComboSport", "StartUp", "ComboSport", CStr(ComboSport.SelectedItem))
+
+    End Sub
+
+    Private Function StoiximaGrParser() As Boolean
+        Dim Start As Integer
+        Dim Lend As Integer
+        Dim count As Integer = 0
+        Dim stringSeparators() As String
+        Dim str_array As ArrayList = New ArrayList
+        Dim substring_Game As String
+        Dim Game_List As String
+        stringSeparators = XML_Str_Getting.Split("w")
+        If stringSeparators(0) = "" Then
+            stringSeparators(0) = "Nothing..."
+        End If
+
+        For Each element In stringSeparators
+            If Not element = "Nothing..." Then
+                Start = stringSeparators(count).IndexOf("(") + 1
+                Lend = stringSeparators(count).LastIndexOf(")")
+                str_array.Add(stringSeparators(count).Substring(Start, Lend - Start))
+            End If
+            count += 1
+        Next
+
+        For Each element In str_array
+            Game_List = CType(element, String)
+            Game_List = Game_List.Replace("'", "")
+            stringSeparators = Game_List.Split(",")
+
+            If stringSeparators.Count >= 25 Then
+
+                If stringSeparators(17) <> "" Then
+                    substring_Game = " (Ημ. " + stringSeparators(17) + ")"
+                Else
+                    substring_Game = ""
+                End If
+
+                If stringSeparators(19) <> "0" Or OnlyLiveChk.Checked = False Then
+                    'LIVE
+                    Game_List = stringSeparators(3) + " " + stringSeparators(1) + " Στο " + stringSeparators(19) + "'  " + stringSeparators(7) + " - " + stringSeparators(9) + " " + stringSeparators(15) + substring_Game
+                    ListBox1.Items.Add(Game_List)
+                    Pages.Add(Game_List)
+
+                End If
+
+            Else
+                Game_List = stringSeparators(3) + " " + stringSeparators(1) + "'  " + stringSeparators(2) + "'  " + stringSeparators(7) + " - " + stringSeparators(9)
+                ListBox1.Items.Add(Game_List)
+                Pages.Add(Game_List)
+
+            End If
+
+        Next
+
+        Return True
+
+    End Function
+
+    Private Sub BackgroundWorker1_DoWork(ByVal sender As System.Object, ByVal e As System.ComponentModel.DoWorkEventArgs) Handles BackgroundWorker1.DoWork
+        Dim Title As Integer
+        Dim request As HttpWebRequest = HttpWebRequest.Create(URL_XML)
+        Dim response As WebResponse = WebRequest.Create(URL_XML).GetResponse
+        Dim reader As StreamReader = New StreamReader(response.GetResponseStream())
+        XML_Str_Getting = reader.ReadToEnd
+
+        'Search 
+        If XML_Str_Getting.Contains("<head><title>" + vbCrLf + vbTab + "Το Στοίχημα" + vbCrLf + "</title>") Then
+
+            'REMOVE ADDRESS HEAD....
+            Title = XML_Str_Getting.IndexOf("w(")
+            Title_Of_Document = Title_Of_Document
+            Title = XML_Str_Getting.IndexOf("w(")
+            XML_Str_Getting = XML_Str_Getting.Substring(Title, XML_Str_Getting.Length - Title)
+
+        End If
+
+    End Sub
+    Private Sub JsonParse()
+        Dim request As HttpWebRequest = HttpWebRequest.Create(URL_XML)
+        Dim response As WebResponse = WebRequest.Create(URL_XML).GetResponse
+        Dim reader As StreamReader = New StreamReader(response.GetResponseStream())
+        XML_Str_Getting = reader.ReadToEnd
+        Dim o As JObject = New JObject
+
+        Dim c_string As Object = JsonConvert.DeserializeObject(Of Object)(XML_Str_Getting)
+        ListBox1.Items.Add(c_string("base") & " rates - " & c_string("date"))
+
+        ListBox1.Items.Add("USD: " & c_string("rates")("USD"))
+        ListBox1.Items.Add("JPY: " & c_string("rates")("JPY"))
+        ListBox1.Items.Add("GBP: " & c_string("rates")("GBP"))
+        ListBox1.Items.Add("CAD: " & c_string("rates")("CAD"))
+        ListBox1.Items.Add("HKD: " & c_string("rates")("HKD"))
+        ListBox1.Items.Add("NZD: " & c_string("rates")("NZD"))
+        ListBox1.Items.Add("CHF: " & c_string("rates")("CHF"))
+        ListBox1.Items.Add("ZAR: " & c_string("rates")("ZAR"))
+        ListBox1.Items.Add("IDR: " & c_string("rates")("IDR"))
+    End Sub
+
+
+    'Time Scan Url Updates
+    Private Sub TimerScanServer_Tick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TimerScanServer.Tick
+
+        If CheckRssEnable.Checked = True Then
+
+            If XML_Str_Compare = XML_Str_Getting Then
+                If BackgroundWorker1.IsBusy <> True Then
+                    ' Start the asynchronous operation.
+                    BackgroundWorker1.WorkerSupportsCancellation = True
+                    BackgroundWorker1.RunWorkerAsync()
+                End If
+            Else
+                XML_Str_Compare = XML_Str_Getting
+                ListBox1.Items.Clear()
+                Pages.Clear()
+                Pages_html.Clear()
+                GameLinks.Clear()
+                TextBox1.Text = ""
+                Try
+                    ToolStripStatusLabel.Text = "Trying Read Feed..."
+                    If ComboServer.SelectedItem = "StoiximaGr" Then
+                        If StoiximaGrParser() = True Then
+                            FrmPreview.ResetDisplay()
+                        End If
+                        Exit Sub
+                    ElseIf ComboServer.SelectedItem = "ForEx" Then
+                        JsonParse()
+                        Exit Sub
+                    End If
+
+                    Using reader As XmlReader = System.Xml.XmlReader.Create(URL_XML)
+                        Dim feed As SyndicationFeed = SyndicationFeed.Load(reader)
+                        If feed Is Nothing Then
+                            ListBox1.Items.Add("No read nothing")
+                            Exit Sub
+                        End If
+
+
+                        If ComboServer.SelectedItem = "OPAP News" Then
+                            TitleLabel.Text = Convert.ToString(feed.Title.Text)
+                            TitleLabel.Text += "  " + Convert.ToString(feed.LastUpdatedTime.DateTime)
+                            For Each item As Object In feed.Items
+                                Dim htmlstring As String = (item.Summary.Text)
+                                htmlstring = Regex.Replace(htmlstring, "<.*?>", "")
+                                htmlstring = htmlstring.Replace(vbLf, "")
+                                htmlstring = htmlstring.Replace(vbTab, "")
+                                If htmlstring.Substring(0, 1) = "€" Then
+                                    ListBox1.Items.Add((Convert.ToString(item.Title.Text) + " /" + Convert.ToString(item.LastUpdatedTime.datetime.ToString) + " /" + htmlstring.Substring(0, 60) + "..."))
+                                    Pages_html.Add(item.Summary.Text)
+                                    Pages.Add(htmlstring)
+                                End If
+                            Next
+                        ElseIf ComboServer.SelectedItem = "News" Then
+                            TitleLabel.Text = Convert.ToString(feed.Title.Text)
+                            TitleLabel.Text += "  " + Convert.ToString(feed.LastUpdatedTime.DateTime)
+
+                            For Each item As Object In feed.Items
+                                Dim htmlstring As String = (item.Summary.Text)
+                                htmlstring = Regex.Replace(htmlstring, "<.*?>", "")
+                                htmlstring = htmlstring.Replace(vbLf, "")
+                                htmlstring = htmlstring.Replace(vbTab, "")
+                                ListBox1.Items.Add((Convert.ToString(item.PublishDate.datetime.ToString) + " /" + Convert.ToString(item.Title.Text)))
+                                Pages_html.Add(item.Summary.Text)
+                                Pages.Add(Convert.ToString(item.Title.Text))
+                            Next
+
+                        ElseIf ComboServer.SelectedItem = "ScoresPro" Then
+                            TitleLabel.Text = Convert.ToString(feed.Title.Text)
+
+                            For Each item As Object In feed.Items
+                                ListBox1.Items.Add(Convert.ToString(item.PublishDate.LocalDateTime) + " " + Convert.ToString(item.Summary.Text))
+                                Pages.Add(Convert.ToString(item.PublishDate.DateTime) + " " + Convert.ToString(item.Summary.Text))
+                                GameLinks.Add(Convert.ToString(item.id))
+                            Next
+                        End If
+
+                    End Using
+                    ToolStripStatusLabel.Text = "Finished reading feed"
+                    If Form.ActiveForm.Visible = True Then
+                        FrmPreview.ResetDisplay()
+                    End If
+                Catch ex As Exception
+                    WebBrowser1.Navigate("about:blank")
+                    If (WebBrowser1.Document IsNot Nothing) Then
+                        WebBrowser1.Document.Write(String.Empty)
+                    End If
+                    WebBrowser1.DocumentText = ex.ToString
+
+                End Try
+                Exit Sub
+            End If
+        Else
+
+        End If
+
+    End Sub
+
+    Private Sub ButtonTest_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ButtonTest.Click
+
+        XML_Str_Compare = ""
+        TimerScanServer_Tick(sender, e)
+
+    End Sub
+
+    Private Sub ListBox1_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ListBox1.SelectedIndexChanged
+
+        Dim String_Mem As String
+
+        If ComboServer.SelectedItem = "OPAP News" Then
+            String_Mem = Pages_html.Item(ListBox1.SelectedIndex)
+            WebBrowser1.DocumentText = String_Mem
+        ElseIf ComboServer.SelectedItem = "News" Then
+            String_Mem = Pages_html.Item(ListBox1.SelectedIndex)
+            WebBrowser1.Navigate("about:blank")
+            If (WebBrowser1.Document IsNot Nothing) Then
+                WebBrowser1.Document.Write(String.Empty)
+            End If
+            WebBrowser1.DocumentText = String_Mem
+        ElseIf ComboServer.SelectedItem = "ScoresPro" Then
+            Dim GameStr As String
+            GameStr = GameLinks.Item(ListBox1.SelectedIndex)
+            WebBrowser1.Navigate(GameStr)
+        End If
+
+    End Sub
+
+    'Simulation Display....
+    Private Sub SimulatorDisplayToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles SimulatorDisplayToolStripMenuItem.Click
+        FrmPreview.Show()
+    End Sub
+
+
+    Private Sub MobileScreenToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles MobileScreenToolStripMenuItem.Click
+        FrmMobileScreen.Show()
+    End Sub
+
+    Private Sub CheckRssEnable_CheckedChanged(sender As Object, e As EventArgs) Handles CheckRssEnable.CheckedChanged
+        SaveSetting("LiveDisplay", "StartUp", "CheckRssEnable", CStr(CheckRssEnable.Checked))
+    End Sub
+
+    Private Sub CheckMobile_CheckedChanged(sender As Object, e As EventArgs) Handles CheckMobile.CheckedChanged
+        SaveSetting("LiveDisplay", "StartUp", "CheckMobile", CStr(CheckMobile.Checked))
+    End Sub
+
+    'FTDI
+    Private Sub TimerFTDI_Tick(sender As Object, e As EventArgs) Handles TimerFTDI.Tick
+        Dim BufferSize As Integer
+
+        ' Always Connect Automatic
+        If CheckMobile.Checked = True Then
+            If MobileFormClosed = False Then
+                If FrmMobileScreen.Visible = False Then
+                    FrmMobileScreen.Show()
+                End If
+            End If
+        End If
+
+
+        If BackgroundWorkerFTDI.IsBusy <> True Then
+            If lngHandle_terminal <> vbNullString Then
+                If FT_GetQueueStatus(CInt(lngHandle_terminal), BufferSize) <> FT_DEVICE.FT_OK Then
+                    CloseDevice(lngHandle_terminal)
+                    lngHandle_terminal = vbNullString
+                    ToolStripStatusLabel1.Text = "Device disconnected"
+                    ToolStripStatusLabel1.ForeColor = Color.Red
+                    ToolStripUSB.Image = My.Resources.ledCornerRed
+
+                End If
+            End If
+            If lngHandle_terminal = vbNullString Then
+                If Not BackgroundWorkerFTDI.IsBusy = True Then
+                    ' Start the asynchronous operation.
+                    BackgroundWorkerFTDI.WorkerSupportsCancellation = True
+                    BackgroundWorkerFTDI.RunWorkerAsync()
+                End If
+            End If
+        End If
+    End Sub
+
+    Private Sub BackgroundWorkerFTDI_DoWork(ByVal sender As System.Object, ByVal e As System.ComponentModel.DoWorkEventArgs) Handles BackgroundWorkerFTDI.DoWork
+        Dim strDIName As String = ""
+        Dim strSerNumber As String = ""
+        Try
+            Dim x As Integer
+            GetTotalDevices(TotalDevices, EnumListDevices.FTDI_LIST_BY_NUMBER_ONLY)
+            For x = 1 To TotalDevices
+                strDIName = vbNullString
+                strSerNumber = vbNullString
+                GetDescription(x - 1, strDIName)
+                GetSerialNumber(x - 1, strSerNumber)
+
+                If strDIName.Contains("SELTATRO") Then
+                    If InitFTDI(x - 1, 100, 9600) Then
+                        If OpenDeviceNr(x - 1, lngHandle_terminal) = "FT_OK" Then
+                            If Me.InvokeRequired Then
+                                Me.Invoke(Sub() ToolStripUSB.Image = My.Resources.ledCornerGreen)
+                                Me.Invoke(Sub() ToolStripStatusLabel1.ForeColor = Color.Green)
+                                Me.Invoke(Sub() ToolStripStatusLabel1.Text = "Device connected!")
+                            Else
+                                ToolStripUSB.Image = My.Resources.ledCornerGreen
+                                ToolStripStatusLabel1.ForeColor = Color.Green
+                                ToolStripStatusLabel1.Text = "Device connected!"
+                            End If
+
+
+                        End If
+                    End If
+                End If
+            Next
+        Catch ex As Exception
+
+        End Try
+    End Sub
+
+End Class
