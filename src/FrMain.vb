@@ -71,7 +71,7 @@ Public Class FrMain
 
         ElseIf ComboServer.SelectedItem = "ForEx" Then
             URL_XML = FicerForEX
-            ToolStripStatusLabel.Text = "Load Greek News Feed"
+            ToolStripStatusLabel.Text = "Load ForEx Feed"
             WebBrowser1.Visible = True
             TextBox1.Visible = False
             TimerScanServer.Interval = 2000
@@ -82,7 +82,7 @@ Public Class FrMain
 
     Private Sub ComboSport_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ComboSport.SelectedIndexChanged
 
-        SaveSetting("Seltatro_ComboSport", "StartUp", "ComboSport", CStr(ComboSport.SelectedItem))
+        SaveSetting("Seltatro_Livescore", "StartUp", "ComboSport", CStr(ComboSport.SelectedItem))
 
     End Sub
 
@@ -148,6 +148,7 @@ Public Class FrMain
         Dim response As WebResponse = WebRequest.Create(URL_XML).GetResponse
         Dim reader As StreamReader = New StreamReader(response.GetResponseStream())
         XML_Str_Getting = reader.ReadToEnd
+        response.Close()
 
         'Search 
         If XML_Str_Getting.Contains("<head><title>" + vbCrLf + vbTab + "Το Στοίχημα" + vbCrLf + "</title>") Then
@@ -166,6 +167,7 @@ Public Class FrMain
         Dim response As WebResponse = WebRequest.Create(URL_XML).GetResponse
         Dim reader As StreamReader = New StreamReader(response.GetResponseStream())
         XML_Str_Getting = reader.ReadToEnd
+        response.Close()
         Dim o As JObject = New JObject
 
         Dim c_string As Object = JsonConvert.DeserializeObject(Of Object)(XML_Str_Getting)
