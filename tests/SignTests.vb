@@ -4,6 +4,15 @@ Public Class SignTests
         Return WaitFor(Function() main.ToolStripStatusLabel1.Text = "Device connected!", seconds)
     End Function
 
+    ''' <summary>Starts the program with the sign plugged in, once it is connected.</summary>
+    Private Shared Function StartWithSign() As FrMain
+        Sign.Unplug()
+        Sign.Plug("SELTATRO LED")
+        Dim main = StartMain()
+        Assert.True(Connected(main))
+        Return main
+    End Function
+
     Private Shared Function StartMobile(main As FrMain) As FrmMobileScreen
         main.MobileScreenToolStripMenuItem.PerformClick()
         Return Forms.FrmMobileScreen
@@ -79,10 +88,7 @@ Public Class SignTests
     <Fact>
     Public Sub APresetSendsItsPagesAndAButtonPast16SendsItsName()
         OnUi(Sub()
-                 Sign.Unplug()
-                 Sign.Plug("SELTATRO LED")
-                 Dim main = StartMain()
-                 Assert.True(Connected(main))
+                 Dim main = StartWithSign()
                  Dim mobile = StartMobile(main)
 
                  CType(mobile.GroupKeypad.Controls("KeyButton0"), Button).PerformClick()
@@ -102,10 +108,7 @@ Public Class SignTests
     <InlineData(False, "0")>
     Public Sub FreeTextGoesAsOnePageWithTheBannerFlagOfBigFont(bigFont As Boolean, flag As String)
         OnUi(Sub()
-                 Sign.Unplug()
-                 Sign.Plug("SELTATRO LED")
-                 Dim main = StartMain()
-                 Assert.True(Connected(main))
+                 Dim main = StartWithSign()
                  Dim mobile = StartMobile(main)
                  mobile.CheckBigFont.Checked = bigFont
                  mobile.QuickText.Text = "ΠΡΟΣΟΧΗ ΟΜΙΧΛΗ"
@@ -140,9 +143,7 @@ Public Class SignTests
     <Fact>
     Public Sub ALongFrameOfSeveralPagesReachesTheSignWhole()
         OnUi(Sub()
-                 Sign.Unplug()
-                 Sign.Plug("SELTATRO LED")
-                 Assert.True(Connected(StartMain()))
+                 StartWithSign()
                  ' 2 pages of 6 + 60 bytes: the length byte is 5 + 1 + 132 + 1 = 139, past 127.
                  Dim text = String.Concat(Enumerable.Repeat("ΑΒΓΔΕΖΗΘΙΚ", 6))
                  PagesToSend = {{text, Chr(&HD6) & "1", "#"}, {text.ToLower, Chr(&HD6) & "0", "$"}}
