@@ -8,7 +8,7 @@ cd "$(dirname "$0")"
 dotnet build src/LiveDisplay.vbproj -nologo -v q
 gcc -shared -fPIC -o stubs/ftd2xx/libftd2xx.so stubs/ftd2xx/ftd2xx.c
 export FTDI_SIGN=${FTDI_SIGN:-$PWD/sign} FEED_PORT=${FEED_PORT:-8089}
-export http_proxy=http://127.0.0.1:$FEED_PORT LD_LIBRARY_PATH=$PWD/stubs/ftd2xx LANG=el_GR.UTF-8 MONO_IOMAP=all
+export http_proxy=http://127.0.0.1:$FEED_PORT LD_LIBRARY_PATH=$PWD/stubs/ftd2xx LANG=el_GR.UTF-8
 mkdir -p "$FTDI_SIGN"
 trap 'kill $(jobs -p) 2>/dev/null' EXIT
 python3 stubs/feeds/proxy.py "$FEED_PORT" 2>/dev/null &
