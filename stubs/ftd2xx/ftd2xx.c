@@ -14,7 +14,6 @@
 #include <stdlib.h>
 #include <string.h>
 #include <stdint.h>
-#include <time.h>
 
 typedef void *FT_HANDLE;
 typedef unsigned int DWORD;
@@ -30,7 +29,6 @@ static DWORD baud;
 static unsigned char bits, stop, parity;
 static unsigned char frame[4096], reply[64];
 static int frame_len, reply_len;
-static time_t last_write;
 
 static const char *path_of(const char *name)
 {
@@ -154,9 +152,6 @@ FT_STATUS FT_Write(FT_HANDLE h, void *buffer, DWORD size, DWORD *written)
     *written = size;
     if (baud != 9600 || bits != 8 || stop != 0 || parity != 0)
         return FT_OK; /* the sign hears only noise */
-    if (time(NULL) - last_write > 1)
-        frame_len = 0; /* a pause ends an unfinished frame */
-    last_write = time(NULL);
     if (frame_len + size > sizeof frame)
         size = sizeof frame - frame_len;
     memcpy(frame + frame_len, buffer, size);
