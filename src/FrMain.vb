@@ -94,7 +94,7 @@ Public Class FrMain
         Dim str_array As ArrayList = New ArrayList
         Dim substring_Game As String
         Dim Game_List As String
-        stringSeparators = XML_Str_Getting.Split("w")
+        stringSeparators = Regex.Split(XML_Str_Getting, "w(?=\()")
         If stringSeparators(0) = "" Then
             stringSeparators(0) = "Nothing..."
         End If
@@ -129,7 +129,7 @@ Public Class FrMain
 
                 End If
 
-            Else
+            ElseIf stringSeparators.Count >= 10 Then
                 Game_List = stringSeparators(3) + " " + stringSeparators(1) + "'  " + stringSeparators(2) + "'  " + stringSeparators(7) + " - " + stringSeparators(9)
                 ListBox1.Items.Add(Game_List)
                 Pages.Add(Game_List)
@@ -190,7 +190,7 @@ Public Class FrMain
 
         If CheckRssEnable.Checked = True Then
 
-            If XML_Str_Compare = XML_Str_Getting Then
+            If XML_Str_Compare = XML_Str_Getting Or BackgroundWorker1.IsBusy Then
                 If BackgroundWorker1.IsBusy <> True Then
                     ' Start the asynchronous operation.
                     BackgroundWorker1.WorkerSupportsCancellation = True
@@ -231,8 +231,8 @@ Public Class FrMain
                                 htmlstring = Regex.Replace(htmlstring, "<.*?>", "")
                                 htmlstring = htmlstring.Replace(vbLf, "")
                                 htmlstring = htmlstring.Replace(vbTab, "")
-                                If htmlstring.Substring(0, 1) = "€" Then
-                                    ListBox1.Items.Add((Convert.ToString(item.Title.Text) + " /" + Convert.ToString(item.LastUpdatedTime.datetime.ToString) + " /" + htmlstring.Substring(0, 60) + "..."))
+                                If Strings.Left(htmlstring, 1) = "€" Then
+                                    ListBox1.Items.Add((Convert.ToString(item.Title.Text) + " /" + Convert.ToString(item.LastUpdatedTime.datetime.ToString) + " /" + Strings.Left(htmlstring, 60) + "..."))
                                     Pages_html.Add(item.Summary.Text)
                                     Pages.Add(htmlstring)
                                 End If
@@ -263,7 +263,7 @@ Public Class FrMain
 
                     End Using
                     ToolStripStatusLabel.Text = "Finished reading feed"
-                    If Form.ActiveForm.Visible = True Then
+                    If Form.ActiveForm IsNot Nothing AndAlso Form.ActiveForm.Visible = True Then
                         FrmPreview.ResetDisplay()
                     End If
                 Catch ex As Exception
@@ -293,17 +293,18 @@ Public Class FrMain
 
         Dim String_Mem As String
 
-        If ComboServer.SelectedItem = "OPAP News" Then
+        If ListBox1.SelectedIndex = -1 Then Exit Sub
+        If ComboServer.SelectedItem = "OPAP News" And ListBox1.SelectedIndex < Pages_html.Count Then
             String_Mem = Pages_html.Item(ListBox1.SelectedIndex)
             WebBrowser1.DocumentText = String_Mem
-        ElseIf ComboServer.SelectedItem = "News" Then
+        ElseIf ComboServer.SelectedItem = "News" And ListBox1.SelectedIndex < Pages_html.Count Then
             String_Mem = Pages_html.Item(ListBox1.SelectedIndex)
             WebBrowser1.Navigate("about:blank")
             If (WebBrowser1.Document IsNot Nothing) Then
                 WebBrowser1.Document.Write(String.Empty)
             End If
             WebBrowser1.DocumentText = String_Mem
-        ElseIf ComboServer.SelectedItem = "ScoresPro" Then
+        ElseIf ComboServer.SelectedItem = "ScoresPro" And ListBox1.SelectedIndex < GameLinks.Count Then
             Dim GameStr As String
             GameStr = GameLinks.Item(ListBox1.SelectedIndex)
             WebBrowser1.Navigate(GameStr)
@@ -388,7 +389,7 @@ Public Class FrMain
                                 ToolStripStatusLabel1.ForeColor = Color.Green
                                 ToolStripStatusLabel1.Text = "Device connected!"
                             End If
-
+                            Exit For
 
                         End If
                     End If

@@ -60,14 +60,15 @@ Public Class FeedTests
     Public Sub StoiximaGrListsOneLinePerGameAndOnlyLiveLeavesOutGamesNotStarted()
         OnUi(Sub()
                  Dim main = Read("StoiximaGr", "<html><head><title>" & vbCrLf & vbTab & "Το Στοίχημα" & vbCrLf & "</title></head><body><script>" & vbCrLf &
-                                 Record("ΑΡΗΣ", "ΛΑΜΙΑ", "1-0", "35") & Record("ΒΟΛΟΣ", "ΟΦΗ", "0-0", "0") & "</script></body></html>")
-                 Dim live = "ΛΑΜΙΑ ΑΡΗΣ Στο 35'  1 - 0 Σούπερ Λίγκα (Ημ. 14/12)"
-                 Assert.Equal({live, "ΟΦΗ ΒΟΛΟΣ Στο 0'  0 - 0 Σούπερ Λίγκα (Ημ. 14/12)"}, main.ListBox1.Items.Cast(Of String))
+                                 Record("ΑΡΗΣ", "ΛΑΜΙΑ", "1-0", "35") & Record("ΒΟΛΟΣ", "ΟΦΗ", "0-0", "0") & Record("Swansea", "Norwich", "2-1", "80") &
+                                 "</script></body></html>")
+                 Dim live = {"ΛΑΜΙΑ ΑΡΗΣ Στο 35'  1 - 0 Σούπερ Λίγκα (Ημ. 14/12)", "Norwich Swansea Στο 80'  2 - 1 Σούπερ Λίγκα (Ημ. 14/12)"}
+                 Assert.Equal({live(0), "ΟΦΗ ΒΟΛΟΣ Στο 0'  0 - 0 Σούπερ Λίγκα (Ημ. 14/12)", live(1)}, main.ListBox1.Items.Cast(Of String))
 
                  main.OnlyLiveChk.Checked = True
                  main.ButtonTest.PerformClick()
-                 Assert.Equal({live}, main.ListBox1.Items.Cast(Of String))
-                 Assert.Equal({live}, main.Pages.Cast(Of String))
+                 Assert.Equal(live, main.ListBox1.Items.Cast(Of String))
+                 Assert.Equal(live, main.Pages.Cast(Of String))
              End Sub)
     End Sub
 
@@ -78,10 +79,13 @@ Public Class FeedTests
                  Dim winners = "<b>€ 830.000</b> μοιράστηκαν σε δώδεκα νικητές της δεύτερης κατηγορίας του Λόττο"
                  Dim main = Read("OPAP News", Rss("Lotto", Item("Κλήρωση 1", jackpot, "http://draws/1", Kickoff),
                                                   Item("Κλήρωση 2", "<p>Δεν υπήρξαν νικητές.</p>", "http://draws/2", Kickoff),
-                                                  Item("Κλήρωση 3", winners, "http://draws/3", Kickoff)))
+                                                  Item("Κλήρωση 3", winners, "http://draws/3", Kickoff),
+                                                  Item("Κλήρωση 4", "", "http://draws/4", Kickoff),
+                                                  Item("Κλήρωση 5", "<p>€ 5.000</p>", "http://draws/5", Kickoff)))
                  Dim updated = " /" & Date.MinValue.ToString & " /"
                  Assert.Equal({"Κλήρωση 1" & updated & "€ 1.250.000 το τζακ-ποτ της επόμενης κλήρωσης του Λόττο, αρι...",
-                               "Κλήρωση 3" & updated & "€ 830.000 μοιράστηκαν σε δώδεκα νικητές της δεύτερης κατηγορ..."}, main.ListBox1.Items.Cast(Of String))
+                               "Κλήρωση 3" & updated & "€ 830.000 μοιράστηκαν σε δώδεκα νικητές της δεύτερης κατηγορ...",
+                               "Κλήρωση 5" & updated & "€ 5.000..."}, main.ListBox1.Items.Cast(Of String))
 
                  ' The browser pane gets the chosen item's HTML (Mono's pane has no engine and shows none).
                  main.ListBox1.SelectedIndex = 1
@@ -134,6 +138,7 @@ Public Class FeedTests
         OnUi(Sub()
                  Dim main = StartMain()
                  Assert.Equal({"Ready with: ScoresPro"}, main.ListBox1.Items.Cast(Of String))
+                 main.ListBox1.SelectedIndex = 0 ' a row that no feed item stands behind
                  Assert.Equal("Soccer", main.ComboSport.SelectedItem)
                  Assert.False(main.CheckRssEnable.Checked)
                  main.ComboServer.SelectedItem = "News"
