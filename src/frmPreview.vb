@@ -29,10 +29,9 @@ Public Class FrmPreview
             page_max = FrMain.Pages.Count
             LabelScroll.Left = Me.Size.Width - 10
             If page_max > 0 Then
-                If Page_Count = -1 Then
+                If Page_Count = -1 Or Page_Count >= page_max Then
                     Page_Count = 0
                 End If
-                ' Keeps the previous text if Page_Count is past the current page count.
                 If FrMain.Pages.Count > Page_Count Then
                     LabelScroll.Text = FrMain.Pages.Item(Page_Count)
                 End If
