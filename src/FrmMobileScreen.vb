@@ -376,10 +376,9 @@ Public Class FrmMobileScreen
         ' the timer retries every 3 seconds until one send succeeds.
         If SentToDisplay() Then
             ButtonSend.BackColor = Color.SpringGreen
+            TimerResend.Enabled = False
         Else
             ButtonSend.BackColor = Color.Red
-            ' The timer is not stopped when a send succeeds here. It is only turned off inside its
-            ' own Tick after a success.
             TimerResend.Enabled = True
         End If
     End Sub
@@ -411,9 +410,11 @@ Public Class FrmMobileScreen
 
 
         PagesToSend = QuickSurviceCode
+        Key_Pressed = Nothing
         ButtonSend.BackColor = Color.Yellow
         If SentToDisplay() Then
             ButtonSend.BackColor = Color.SpringGreen
+            TimerResend.Enabled = False
             ' The preview is updated only after the sign accepts the text.
             TextDisplay.Text = QuickText.Text
         Else
@@ -437,9 +438,8 @@ Public Class FrmMobileScreen
         ButtonSend.BackColor = Color.Yellow
         If SentToDisplay() Then
             ButtonSend.BackColor = Color.SpringGreen
-            ' After any successful retry the preview shows the free text, whichever message was
-            ' being retried.
-            TextDisplay.Text = QuickText.Text
+            ' A preset's caption is already in the preview. A retried free text is shown once sent.
+            If Key_Pressed Is Nothing Then TextDisplay.Text = QuickText.Text
             TimerResend.Enabled = False
         Else
             ButtonSend.BackColor = Color.Red
