@@ -14,12 +14,12 @@ Public Class FrMain
     Public XML_Str_Getting As String
     Public Title_Of_Document As String = "Title"
     Public URL_XML As String = "http://www.scorespro.com/rss2/live-soccer.xml"
-    Public Scorepro_Socer As String = "http://www.scorespro.com/rss2/live-soccer.xml"
+    Public ScoresPro_Soccer As String = "http://www.scorespro.com/rss2/live-soccer.xml"
     Public OPAP_News As String = "http://applications.opap.gr/gamefeeds/feeds/games/lotto.rss"
     Public ImportantNews As String = "http://www.news.gr/rss.ashx?colid=2"
     Public InGrGreece As String = "http://rss.in.gr/feed/news/greece/"
     Public ToStoiximaGr As String = "http://www.tostoixima.gr/live_soccer_main.aspx?id=3"
-    Public FicerForEX As String = "http://api.fixer.io/latest"
+    Public FixerForEx As String = "http://api.fixer.io/latest"
     Public GameLinks As New ArrayList
     Public Pages As New ArrayList
     Public Pages_html As New ArrayList
@@ -42,7 +42,7 @@ Public Class FrMain
 
         SaveSetting("Seltatro_Livescore", "StartUp", "ComboServer", CStr(ComboServer.SelectedItem))
         If ComboServer.SelectedItem = "ScoresPro" Then
-            URL_XML = Scorepro_Socer
+            URL_XML = ScoresPro_Soccer
             WebBrowser1.Visible = True
             TextBox1.Visible = False
             ToolStripStatusLabel.Text = "Load Score Pro Feed"
@@ -70,7 +70,7 @@ Public Class FrMain
             TimerScanServer.Interval = 2000
 
         ElseIf ComboServer.SelectedItem = "ForEx" Then
-            URL_XML = FicerForEX
+            URL_XML = FixerForEx
             ToolStripStatusLabel.Text = "Load ForEx Feed"
             WebBrowser1.Visible = True
             TextBox1.Visible = False
