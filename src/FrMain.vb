@@ -4,7 +4,6 @@ Imports System.Xml
 Imports System.ServiceModel.Syndication
 Imports System.Text.RegularExpressions
 Imports Newtonsoft.Json
-Imports Newtonsoft.Json.Linq
 Imports System.ComponentModel
 
 
@@ -144,7 +143,6 @@ Public Class FrMain
 
     Private Sub BackgroundWorker1_DoWork(ByVal sender As System.Object, ByVal e As System.ComponentModel.DoWorkEventArgs) Handles BackgroundWorker1.DoWork
         Dim Title As Integer
-        Dim request As HttpWebRequest = HttpWebRequest.Create(URL_XML)
         Dim response As WebResponse = WebRequest.Create(URL_XML).GetResponse
         Dim reader As StreamReader = New StreamReader(response.GetResponseStream())
         XML_Str_Getting = reader.ReadToEnd
@@ -155,33 +153,29 @@ Public Class FrMain
 
             'REMOVE ADDRESS HEAD....
             Title = XML_Str_Getting.IndexOf("w(")
-            Title_Of_Document = Title_Of_Document
-            Title = XML_Str_Getting.IndexOf("w(")
             XML_Str_Getting = XML_Str_Getting.Substring(Title, XML_Str_Getting.Length - Title)
 
         End If
 
     End Sub
     Private Sub JsonParse()
-        Dim request As HttpWebRequest = HttpWebRequest.Create(URL_XML)
         Dim response As WebResponse = WebRequest.Create(URL_XML).GetResponse
         Dim reader As StreamReader = New StreamReader(response.GetResponseStream())
         XML_Str_Getting = reader.ReadToEnd
         response.Close()
-        Dim o As JObject = New JObject
 
-        Dim c_string As Object = JsonConvert.DeserializeObject(Of Object)(XML_Str_Getting)
-        ListBox1.Items.Add(c_string("base") & " rates - " & c_string("date"))
+        Dim Json_Rates As Object = JsonConvert.DeserializeObject(Of Object)(XML_Str_Getting)
+        ListBox1.Items.Add(Json_Rates("base") & " rates - " & Json_Rates("date"))
 
-        ListBox1.Items.Add("USD: " & c_string("rates")("USD"))
-        ListBox1.Items.Add("JPY: " & c_string("rates")("JPY"))
-        ListBox1.Items.Add("GBP: " & c_string("rates")("GBP"))
-        ListBox1.Items.Add("CAD: " & c_string("rates")("CAD"))
-        ListBox1.Items.Add("HKD: " & c_string("rates")("HKD"))
-        ListBox1.Items.Add("NZD: " & c_string("rates")("NZD"))
-        ListBox1.Items.Add("CHF: " & c_string("rates")("CHF"))
-        ListBox1.Items.Add("ZAR: " & c_string("rates")("ZAR"))
-        ListBox1.Items.Add("IDR: " & c_string("rates")("IDR"))
+        ListBox1.Items.Add("USD: " & Json_Rates("rates")("USD"))
+        ListBox1.Items.Add("JPY: " & Json_Rates("rates")("JPY"))
+        ListBox1.Items.Add("GBP: " & Json_Rates("rates")("GBP"))
+        ListBox1.Items.Add("CAD: " & Json_Rates("rates")("CAD"))
+        ListBox1.Items.Add("HKD: " & Json_Rates("rates")("HKD"))
+        ListBox1.Items.Add("NZD: " & Json_Rates("rates")("NZD"))
+        ListBox1.Items.Add("CHF: " & Json_Rates("rates")("CHF"))
+        ListBox1.Items.Add("ZAR: " & Json_Rates("rates")("ZAR"))
+        ListBox1.Items.Add("IDR: " & Json_Rates("rates")("IDR"))
     End Sub
 
 
@@ -224,35 +218,35 @@ Public Class FrMain
 
 
                         If ComboServer.SelectedItem = "OPAP News" Then
-                            TitleLabel.Text = Convert.ToString(feed.Title.Text)
+                            TitleLabel.Text = feed.Title.Text
                             TitleLabel.Text += "  " + Convert.ToString(feed.LastUpdatedTime.DateTime)
                             For Each item As Object In feed.Items
-                                Dim htmlstring As String = (item.Summary.Text)
+                                Dim htmlstring As String = item.Summary.Text
                                 htmlstring = Regex.Replace(htmlstring, "<.*?>", "")
                                 htmlstring = htmlstring.Replace(vbLf, "")
                                 htmlstring = htmlstring.Replace(vbTab, "")
                                 If Strings.Left(htmlstring, 1) = "€" Then
-                                    ListBox1.Items.Add((Convert.ToString(item.Title.Text) + " /" + Convert.ToString(item.LastUpdatedTime.datetime.ToString) + " /" + Strings.Left(htmlstring, 60) + "..."))
+                                    ListBox1.Items.Add(Convert.ToString(item.Title.Text) + " /" + item.LastUpdatedTime.DateTime.ToString + " /" + Strings.Left(htmlstring, 60) + "...")
                                     Pages_html.Add(item.Summary.Text)
                                     Pages.Add(htmlstring)
                                 End If
                             Next
                         ElseIf ComboServer.SelectedItem = "News" Then
-                            TitleLabel.Text = Convert.ToString(feed.Title.Text)
+                            TitleLabel.Text = feed.Title.Text
                             TitleLabel.Text += "  " + Convert.ToString(feed.LastUpdatedTime.DateTime)
 
                             For Each item As Object In feed.Items
-                                Dim htmlstring As String = (item.Summary.Text)
+                                Dim htmlstring As String = item.Summary.Text
                                 htmlstring = Regex.Replace(htmlstring, "<.*?>", "")
                                 htmlstring = htmlstring.Replace(vbLf, "")
                                 htmlstring = htmlstring.Replace(vbTab, "")
-                                ListBox1.Items.Add((Convert.ToString(item.PublishDate.datetime.ToString) + " /" + Convert.ToString(item.Title.Text)))
+                                ListBox1.Items.Add(item.PublishDate.DateTime.ToString + " /" + Convert.ToString(item.Title.Text))
                                 Pages_html.Add(item.Summary.Text)
                                 Pages.Add(Convert.ToString(item.Title.Text))
                             Next
 
                         ElseIf ComboServer.SelectedItem = "ScoresPro" Then
-                            TitleLabel.Text = Convert.ToString(feed.Title.Text)
+                            TitleLabel.Text = feed.Title.Text
 
                             For Each item As Object In feed.Items
                                 ListBox1.Items.Add(Convert.ToString(item.PublishDate.LocalDateTime) + " " + Convert.ToString(item.Summary.Text))
@@ -274,10 +268,7 @@ Public Class FrMain
                     WebBrowser1.DocumentText = ex.ToString
 
                 End Try
-                Exit Sub
             End If
-        Else
-
         End If
 
     End Sub
@@ -291,23 +282,17 @@ Public Class FrMain
 
     Private Sub ListBox1_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ListBox1.SelectedIndexChanged
 
-        Dim String_Mem As String
-
         If ListBox1.SelectedIndex = -1 Then Exit Sub
         If ComboServer.SelectedItem = "OPAP News" And ListBox1.SelectedIndex < Pages_html.Count Then
-            String_Mem = Pages_html.Item(ListBox1.SelectedIndex)
-            WebBrowser1.DocumentText = String_Mem
+            WebBrowser1.DocumentText = Pages_html.Item(ListBox1.SelectedIndex)
         ElseIf ComboServer.SelectedItem = "News" And ListBox1.SelectedIndex < Pages_html.Count Then
-            String_Mem = Pages_html.Item(ListBox1.SelectedIndex)
             WebBrowser1.Navigate("about:blank")
             If (WebBrowser1.Document IsNot Nothing) Then
                 WebBrowser1.Document.Write(String.Empty)
             End If
-            WebBrowser1.DocumentText = String_Mem
+            WebBrowser1.DocumentText = Pages_html.Item(ListBox1.SelectedIndex)
         ElseIf ComboServer.SelectedItem = "ScoresPro" And ListBox1.SelectedIndex < GameLinks.Count Then
-            Dim GameStr As String
-            GameStr = GameLinks.Item(ListBox1.SelectedIndex)
-            WebBrowser1.Navigate(GameStr)
+            WebBrowser1.Navigate(GameLinks.Item(ListBox1.SelectedIndex))
         End If
 
     End Sub
