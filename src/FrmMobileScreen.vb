@@ -61,7 +61,7 @@ Public Class FrmMobileScreen
         Me.Location = New Point(0, 0)
 
 
-        Dim KeysName As New List(Of [String])
+        Dim KeysName As New List(Of String)
         ' This runs from 1, not 0, so the unused slot 0 is skipped and exactly 32 buttons are
         ' made.
         For x As Integer = 1 To 32
@@ -71,21 +71,21 @@ Public Class FrmMobileScreen
         Dim left As Integer
         Dim top As Integer
 
-        For Each Say As [String] In KeysName
-            Dim NAME = New Button()
+        For Each Caption As String In KeysName
+            Dim NewKey = New Button()
             ' Names are zero-based, so "KeyButton0" carries the caption from QuickSurvice(1). The
             ' Select Case in KeyButton_Checked matches on this name, not on the caption.
-            NAME.Name = "KeyButton" & KeyButton.Count
-            NAME.Text = Say
-            NAME.Height = 70
-            NAME.Width = 220
-            NAME.Font = New Font(FontFamily.GenericSansSerif, 15, FontStyle.Bold)
+            NewKey.Name = "KeyButton" & KeyButton.Count
+            NewKey.Text = Caption
+            NewKey.Height = 70
+            NewKey.Width = 220
+            NewKey.Font = New Font(FontFamily.GenericSansSerif, 15, FontStyle.Bold)
             ' The first 16 buttons go on the first keypad and the rest on the second. Both use the
             ' same 4 by 4 grid, shown one at a time.
             If KeyButton.Count < 16 Then
-                GroupKeypad.Controls.Add(NAME)
+                GroupKeypad.Controls.Add(NewKey)
             Else
-                GroupKeypad2.Controls.Add(NAME)
+                GroupKeypad2.Controls.Add(NewKey)
             End If
             If KeyButton.Count < 4 Then
                 top = 0
@@ -114,16 +114,16 @@ Public Class FrmMobileScreen
             End If
             ' Each column is one button width. For example, button 5 is row 1, column 1, so it
             ' lands at left 250 and top 110.
-            left = (left * (220)) + 30
+            left = left * 220 + 30
             top = top + 40
-            NAME.Location = (New Point(left, top))
+            NewKey.Location = New Point(left, top)
             ' The tab order follows creation order, across both keypads.
-            NAME.TabIndex = KeyButton.Count
-            NAME.UseVisualStyleBackColor = True
-            NAME.ForeColor = Color.DarkBlue
-            KeyButton.Add(NAME)
+            NewKey.TabIndex = KeyButton.Count
+            NewKey.UseVisualStyleBackColor = True
+            NewKey.ForeColor = Color.DarkBlue
+            KeyButton.Add(NewKey)
             ' Here we add the handler.  
-            AddHandler NAME.Click, AddressOf KeyButton_Checked
+            AddHandler NewKey.Click, AddressOf KeyButton_Checked
         Next
         ' set the size and the position of both group boxes
         GroupKeypad.Width = 940

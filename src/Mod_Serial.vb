@@ -16,7 +16,7 @@ Module Mod_Serial
         ' "0" here goes into every page record after its SOH byte. The variable becomes the reply
         ' buffer only after the loop has used it.
         strRecd = "0"
-        strFullCommand = Chr(&H1) + "U" + Chr(&HAAS) + Chr(&H0) + Chr(&HA1)
+        strFullCommand = Chr(&H1) + "U" + Chr(&HAA) + Chr(&H0) + Chr(&HA1)
         strCommand = Chr(&H2)
         For iLoop As Integer = 0 To PagesToSend.GetUpperBound(0)
             ' Columns are sent in reverse order, 2 then 1 then 0, and each record ends in a zero

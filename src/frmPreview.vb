@@ -35,7 +35,7 @@ Public Class FrmPreview
                 If FrMain.Pages.Count > Page_Count Then
                     LabelScroll.Text = FrMain.Pages.Item(Page_Count)
                 End If
-                Me.Text = "Preview / page: " & (Page_Count + 1.ToString)
+                Me.Text = "Preview / page: " & (Page_Count + 1).ToString
                 Page_Count += 1
                 If Page_Count >= FrMain.Pages.Count Then
                     Page_Count = 0
